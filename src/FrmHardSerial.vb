@@ -21,7 +21,7 @@ Public Class FrmHardSerial
             If strSplitString.Length > 2 Then
                 strFirst = strSplitString(2)
             End If
-            strSecond = strFirst
+            strSecond = strFirst.ToUpper
 
             ' Each letter becomes its alphabet position plus 10 (A=11 to Z=36), so the result is a
             ' string of digits that can be longer than the input, not a parsed number. For
