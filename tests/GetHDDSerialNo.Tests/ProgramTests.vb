@@ -112,17 +112,20 @@ Public Class ProgramTests
         End Using
     End Function
 
-    ' Clicks the shown window of that name, such as a button of another process.
-    Private Shared Sub ClickWindow(ByVal name As String)
-        For tries As Integer = 1 To 100
-            Thread.Sleep(100)
-            Dim window As String = Xdotool("search --onlyvisible --name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault(Function(id) Xdotool("getwindowname " & id).Trim() = name)
-            If window IsNot Nothing Then
-                Xdotool("mousemove --window " & window & " 20 10 click 1")
-                Return
-            End If
+    ' The shown window of that name, such as a button of another process, or Nothing.
+    Private Shared Function FindWindow(ByVal name As String) As String
+        Return Xdotool("search --onlyvisible --name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault(Function(id) Xdotool("getwindowname " & id).Trim() = name)
+    End Function
+
+    ' Clicks the window of that name until done, as a user clicks again while a window is still being drawn.
+    Private Shared Sub ClickUntil(ByVal name As String, ByVal done As Func(Of Boolean))
+        For tries As Integer = 1 To 50
+            Dim window As String = FindWindow(name)
+            If window IsNot Nothing Then Xdotool("mousemove --window " & window & " 20 10 click 1")
+            Thread.Sleep(200)
+            If done() Then Return
         Next
-        Throw New TimeoutException(name & " was not shown")
+        Throw New TimeoutException("clicking " & name & " did nothing")
     End Sub
 
     ' Yes ends the whole process, so it is tried on the built program in a process of its own.
@@ -130,9 +133,8 @@ Public Class ProgramTests
     Public Sub ExitAnsweredYesEndsTheProgram()
         Using program As Process = Process.Start(New ProcessStartInfo("mono", "GetHDDSerialNo.exe") With {.UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})
             Try
-                ClickWindow("انهاء")
-                ClickWindow("Yes")
-                Assert.True(program.WaitForExit(20000))
+                ClickUntil("انهاء", Function() FindWindow("Yes") IsNot Nothing)
+                ClickUntil("Yes", Function() program.HasExited)
             Finally
                 If Not program.HasExited Then program.Kill()
             End Try
