@@ -87,7 +87,10 @@ Public Class FrmHardSerial
             txtResult.Text += "Size :" & FormatNumber(CLng(Mo("Size")) / 1024 / 1024 / 1024, 2) & " GB" + vbNewLine
             txtResult.Text += "pnpDeviceID :" & Mo("pnpDeviceID") & vbNewLine
             txtResult.Text += "SerialNumber :" + GetCorrectSerialNumber(CStr(Mo("pnpDeviceID"))) + vbNewLine + vbNewLine
+            Mo.Dispose()
         Next
+        Col.Dispose()
+        Searcher.Dispose()
 
     End Sub
 
@@ -100,6 +103,6 @@ Public Class FrmHardSerial
 
     Private Sub BtnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnExit.Click
         ' End stops the process at once, without closing events.
-        If MsgBox("هل تريد انهاء البرنامج", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question) = MsgBoxResult.Yes Then End
+        If MsgBox("هل تريد انهاء البرنامج", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then End
     End Sub
     End Class

@@ -49,6 +49,10 @@ Public Class ManagementObjectSearcher
         Next
         Return New ManagementObjectCollection(found)
     End Function
+
+    ' The file is read whole in Get, so nothing is held to release.
+    Public Sub Dispose()
+    End Sub
 End Class
 
 Public Class ManagementObjectCollection
@@ -63,6 +67,9 @@ Public Class ManagementObjectCollection
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return Items.GetEnumerator()
     End Function
+
+    Public Sub Dispose()
+    End Sub
 End Class
 
 Public Class ManagementObject
@@ -74,4 +81,7 @@ Public Class ManagementObject
             Return Properties(propertyName)
         End Get
     End Property
+
+    Public Sub Dispose()
+    End Sub
 End Class
