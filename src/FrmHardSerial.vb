@@ -1,7 +1,4 @@
 Imports System
-Imports System.Security
-Imports System.Drawing.Size
-Imports System.Drawing.Point
 Imports System.Management
 Public Class FrmHardSerial
     Private Function GetCorrectSerialNumber(ByVal strPnpDeviceID As String) As String
